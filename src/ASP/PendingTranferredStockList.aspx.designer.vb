@@ -9,6 +9,7 @@ Namespace ASP
     <CompilerGlobalScope()>
     Public Class pharmacystore_pendingtranferredstocklist_aspx
         Inherits Global.PharmacyStore_PendingTranferredStockList
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Private Shared initialized As Boolean
         Private Shared stringResource As Object
