@@ -26,12 +26,10 @@ Partial Class PharmacyStore_PendingTranferredStockList
             If Not IsPostBack Then
                 _gn.CheckSession()
                 FillRepeater("")
-
+                ' Set on the first load only, after the first fill: the initial list has no date
+                ' bound, and a postback keeps the date that the user picked for the search.
+                txtFrmDate.Value = System.DateTime.Now.Date.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
             End If
-            ' This runs on every request, after the first fill. The initial list is built before
-            ' the from-date is set. On postbacks, Load runs before the click handlers, so later
-            ' searches start from today.
-            txtFrmDate.Value = System.DateTime.Now.Date.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
 
             _gn.CheckSession()
         Catch ex As Exception
