@@ -4,8 +4,8 @@ Imports System.Text
 Imports System.Text.RegularExpressions
 Imports System.Web.Script.Serialization
 
-' A browser's session with the started site (SITE_URL): signs in through the sign-in stand-in,
-' opens the page, posts it back as its buttons do and calls its page method.
+' A browser's session with the started site (SITE_URL): signs in through the sign-in stand-in
+' (none for an empty user), opens the page, posts it back as its buttons do and calls its page method.
 Public Class SiteSession
     Public Shared ReadOnly BaseUrl As String = If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8090")
     Public Const PageUrl As String = "/PharmacyStore/PendingTranferredStockList.aspx"
@@ -13,7 +13,8 @@ Public Class SiteSession
     Public Html As String
 
     Public Sub New(Optional ByVal userCode As String = "U01", Optional ByVal store As String = "OP")
-        If userCode <> "" Then Client.GetStringAsync("/Login.aspx?UserCode=" & userCode & "&StoreCounter=" & store).Wait()
+        If userCode = "" Then Return
+        Client.GetStringAsync("/Login.aspx?UserCode=" & userCode & "&StoreCounter=" & store).Wait()
         Html = Client.GetStringAsync(PageUrl).Result
     End Sub
 
