@@ -30,15 +30,15 @@ Public Class PharmacyStoreBLLTests
 
     <Fact>
     Public Sub DateBoundsAreWholeDaysAndMinValueIsNoBound()
-        Assert.Equal(4, Listed(Date.MinValue, Date.MinValue).Length)
+        Assert.Equal(5, Listed(Date.MinValue, Date.MinValue).Length)
         Assert.Equal(New String() {"SI/1002", "SI/1003"}, Listed(#12/3/2026#, #12/3/2026#))
-        Assert.Equal(New String() {"SI/2001", "SI/1002", "SI/1003"}, Listed(#12/2/2026#, Date.MinValue))
+        Assert.Equal(New String() {"SI/2001", "SI/1002", "SI/1003", "SI/1004"}, Listed(#12/2/2026#, Date.MinValue))
         Assert.Equal(New String() {"SI/1001"}, Listed(Date.MinValue, #12/1/2026#))
     End Sub
 
     <Fact>
     Public Sub FiltersAreAppliedAndReceivedTransfersLeftOut()
-        Assert.Equal(New String() {"SI/1001", "SI/1002", "SI/1003"}, Listed(Date.MinValue, Date.MinValue, " AND  stc_DestiStore        ='OP'"))
+        Assert.Equal(New String() {"SI/1001", "SI/1002", "SI/1003", "SI/1004"}, Listed(Date.MinValue, Date.MinValue, " AND  stc_DestiStore        ='OP'"))
         Assert.Equal(New String() {"SI/1002"}, Listed(Date.MinValue, Date.MinValue, " AND  stc_DestiStore        ='OP' AND  STOCKTRANSFER.SU_CODE        ='S002'"))
         Scalar("UPDATE STOCKTRANSFER SET SIC_RECEIVED = 1 WHERE SIC_SLNO = '1002'")
         Assert.Empty(Listed(Date.MinValue, Date.MinValue, " AND  STOCKTRANSFER.SU_CODE        ='S002'"))
