@@ -80,7 +80,7 @@ Namespace Cylaza.Mediware.CAS.Domain
 
         Private Shared Function DayOrNull(ByVal value As Date) As Object
             If value = Date.MinValue Then Return DBNull.Value
-            Return value.ToString("yyyy-MM-dd")
+            Return value.ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture)
         End Function
 
         Private Shared Function OpenConnection() As SqliteConnection
