@@ -45,7 +45,7 @@ CONF
     echo $! > $run/fastcgi.pid
     nginx -p $run -c $run/nginx.conf
     for _ in $(seq 60); do
-        curl -s -o /dev/null "http://127.0.0.1:$port/Login.aspx" && break
+        curl -sf -o /dev/null "http://127.0.0.1:$port/Login.aspx" && break
         sleep 1
     done
     echo "Serving http://127.0.0.1:$port/PharmacyStore/PendingTranferredStockList.aspx"

@@ -32,8 +32,10 @@ Partial Class PharmacyStore_PendingTranferredStockList
             End If
 
             _gn.CheckSession()
-        Catch ex As Exception
+            ' CheckSession's redirect ends the response with a ThreadAbortException: no failure to log.
+        Catch ex As Exception When Not TypeOf ex Is System.Threading.ThreadAbortException
             Dim objGen As New GenFunction
+            objGen.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
         End Try
         _genFn.RunScript(Me, "FrDate();", True)
         _genFn.RunScript(Me, "$('#dvRepeaterGRNSearch').css('height', $(window).height() - 6 - ($('.bottombar').height() + $('#DivTop').height()));", True)
@@ -59,7 +61,7 @@ Partial Class PharmacyStore_PendingTranferredStockList
             If dtpurchasetax.Rows.Count > 0 Then
 
 
-                If IsDBNull(dtpurchasetax.Rows(0)("tx_code")) Or dtpurchasetax.Rows(0)("tx_code") = "" Then
+                If IsDBNull(dtpurchasetax.Rows(0)("tx_code")) OrElse dtpurchasetax.Rows(0)("tx_code") = "" Then
                     _genFn.RunScript(Me, "ShowError('Warning','Zero % purchase tax not set in Tax master');", True)
                     Exit Sub
                 End If
@@ -97,8 +99,8 @@ Partial Class PharmacyStore_PendingTranferredStockList
 
             ResultStr = New Cylaza.Mediware.CAS.Domain.PharmacyStoreBLL().SavePendingTranferredStock(hdnsicslno.Value, hdnhocode.Value, Trim(Session("StoreCounter")), Trim(Session("UserCode")), Txcode)
 
-            ' Result codes are "T" for success, "F" for failure (rethrown and only logged), and
-            ' "I" for item not found. Any other value ends the handler silently.
+            ' Result codes are "T" for success, "F" for failure (thrown, logged and shown to the
+            ' user), and "I" for item not found. Any other value ends the handler silently.
             If Len(ResultStr) > 0 AndAlso Left(ResultStr, 1) = "T" Then
                 ' The success result is "T" followed by the receipt key, and the key is the last
                 ' 10 characters: "TABCDEFGHIJ" gives "ABCDEFGHIJ". If the result is shorter than
@@ -118,6 +120,7 @@ Partial Class PharmacyStore_PendingTranferredStockList
         Catch ex As Exception
             Dim objGen As New GenFunction
             objGen.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            _genFn.RunScript(Me, "ShowError('Error','Transferred stock not saved');", True)
         End Try
     End Sub
     Sub FillRepeater(Optional ByVal grno As String = "")

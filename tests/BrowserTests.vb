@@ -6,12 +6,12 @@ Imports Xunit
 ' The jobs by hand in headless Chromium (Debian's chromium and chromium-driver).
 Public Class BrowserTests
 
-    ' Waits for the condition; an element that a partial postback replaced meanwhile counts as not yet.
+    ' Waits for the condition; an element that a postback replaced or has not yet rendered counts as not yet.
     Private Shared Sub WaitFor(ByVal condition As Func(Of Boolean))
         For i As Integer = 1 To 100
             Try
                 If condition() Then Return
-            Catch ex As StaleElementReferenceException
+            Catch ex As WebDriverException
             End Try
             Thread.Sleep(100)
         Next

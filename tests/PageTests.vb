@@ -70,6 +70,8 @@ Public Class PageTests
         site.PostBack("btngrnconversion", "hdnsicslno", "1001", "hdnhocode", "HO1", "hdnsucode", "S001")
         Assert.Matches("loadGrn\('GR\d{8}'\)", site.Html)
         Assert.DoesNotContain("SI/1001", New SiteSession().ListedTransfers())
+        site.PostBack("btngrnconversion", "hdnsicslno", "1001", "hdnhocode", "HO1", "hdnsucode", "S001")
+        Assert.Contains("ShowError('Error','Transferred stock not saved');", site.Html)
     End Sub
 
     <Fact>
