@@ -20,18 +20,15 @@ Partial Class PharmacyStore_PendingTranferredStockList
     Dim _genFn As New GenFunction
     Protected Sub Page_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
-            Dim objBL As New Cylaza.Mediware.CAS.Domain.PharmacyStoreBLL
-            Dim _gn As New GenFunction
-
             If Not IsPostBack Then
-                _gn.CheckSession()
+                _genFn.CheckSession()
                 FillRepeater("")
                 ' Set on the first load only, after the first fill: the initial list has no date
                 ' bound, and a postback keeps the date that the user picked for the search.
                 txtFrmDate.Value = System.DateTime.Now.Date.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
             End If
 
-            _gn.CheckSession()
+            _genFn.CheckSession()
             ' CheckSession's redirect ends the response with a ThreadAbortException: no failure to log.
         Catch ex As Exception When Not TypeOf ex Is System.Threading.ThreadAbortException
             Dim objGen As New GenFunction
@@ -133,7 +130,6 @@ Partial Class PharmacyStore_PendingTranferredStockList
             Dim dtFrdate As New Date
             Dim dtTodate As New Date
             Dim supcode As String
-            Dim storecode As Object
 
             Dim sfilter As String
 
@@ -155,9 +151,6 @@ Partial Class PharmacyStore_PendingTranferredStockList
 
 
             supcode = ""
-
-            storecode = Session("StoreCounter")
-
 
             sfilter = ""
 
@@ -197,7 +190,6 @@ Partial Class PharmacyStore_PendingTranferredStockList
     <WebMethod(EnableSession:=True)>
     Public Shared Function LoadAjax(paramData As Dictionary(Of String, String)) As String
 
-        Dim ObjBL As New Cylaza.Mediware.CAS.Domain.LabResultBLL
         Dim ReportTypeDt As New DataTable
         Dim strResult As New StringBuilder
         strResult.Append("")
